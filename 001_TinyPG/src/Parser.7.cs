@@ -894,5 +894,600 @@ namespace TinyPG
             parent.Token.UpdateRange(current.Token);
         }
 
+        /// <summary>
+        /// Parses N5_8X2, which N5_7 and N5_8 reach after 't5_8': the end of input, or one more
+        /// character before it.
+        /// </summary>
+        void ParseN5_8X2(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N5_8X2), "N5_8X2");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.eof, TokenType.x5);
+            switch (t.Type)
+            {
+                case TokenType.eof:
+                    // N5_8X2 -> 'eof' 
+                    t = scanner.Scan(TokenType.eof);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.eof)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                case TokenType.x5:
+                    // N5_8X2 -> 'x5' 
+                    t = scanner.Scan(TokenType.x5);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x5)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses Get6, the sixth component: 't6' and then the chain of N6 rules, one for each
+        /// letter of its code.
+        /// </summary>
+        void ParseGet6(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.Get6), "Get6");
+            parent.Nodes.Add(current);
+
+            // Get6 -> 't6' N6_1 
+            t = scanner.Scan(TokenType.t6);
+            node = current.CreateNode(t, t.ToString());
+
+            current.Token.UpdateRange(t);
+            current.Nodes.Add(node);
+            if (t.Type != TokenType.t6)
+            {
+                tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                return;
+            }
+            this.ParseN6_1(current);
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_1: letter 1, letter 2 when letter 1 is left out, or any character and then
+        /// N6_1X.
+        /// </summary>
+        void ParseN6_1(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_1), "N6_1");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_1, TokenType.t6_2, TokenType.x6);
+            switch (t.Type)
+            {
+                case TokenType.t6_1:
+                    // N6_1 -> 't6_1' N6_2 
+                    t = scanner.Scan(TokenType.t6_1);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_1)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_2(current);
+                    break;
+
+                case TokenType.t6_2:
+                    // N6_1 -> 't6_2' N6_3 
+                    t = scanner.Scan(TokenType.t6_2);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_2)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_3(current);
+                    break;
+
+                case TokenType.x6:
+                    // N6_1 -> 'x6' N6_1X 
+                    t = scanner.Scan(TokenType.x6);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x6)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_1X(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_1X, reached after 'x6' at letter 1: the next letter when the character
+        /// replaced letter 1, or letter 1 itself when it was a stray one.
+        /// </summary>
+        void ParseN6_1X(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_1X), "N6_1X");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_2, TokenType.t6_1);
+            switch (t.Type)
+            {
+                case TokenType.t6_2:
+                    // N6_1X -> 't6_2' N6_3 
+                    t = scanner.Scan(TokenType.t6_2);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_2)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_3(current);
+                    break;
+
+                case TokenType.t6_1:
+                    // N6_1X -> 't6_1' N6_2 
+                    t = scanner.Scan(TokenType.t6_1);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_1)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_2(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_2: letter 2, letter 3 when letter 2 is left out, or any character and then
+        /// N6_2X.
+        /// </summary>
+        void ParseN6_2(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_2), "N6_2");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_2, TokenType.t6_3, TokenType.x6);
+            switch (t.Type)
+            {
+                case TokenType.t6_2:
+                    // N6_2 -> 't6_2' N6_3 
+                    t = scanner.Scan(TokenType.t6_2);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_2)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_3(current);
+                    break;
+
+                case TokenType.t6_3:
+                    // N6_2 -> 't6_3' N6_4 
+                    t = scanner.Scan(TokenType.t6_3);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_3)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4(current);
+                    break;
+
+                case TokenType.x6:
+                    // N6_2 -> 'x6' N6_2X 
+                    t = scanner.Scan(TokenType.x6);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x6)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_2X(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_2X, reached after 'x6' at letter 2: the next letter when the character
+        /// replaced letter 2, or letter 2 itself when it was a stray one.
+        /// </summary>
+        void ParseN6_2X(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_2X), "N6_2X");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_3, TokenType.t6_2);
+            switch (t.Type)
+            {
+                case TokenType.t6_3:
+                    // N6_2X -> 't6_3' N6_4 
+                    t = scanner.Scan(TokenType.t6_3);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_3)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4(current);
+                    break;
+
+                case TokenType.t6_2:
+                    // N6_2X -> 't6_2' N6_3 
+                    t = scanner.Scan(TokenType.t6_2);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_2)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_3(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_3: letter 3, letter 4 when letter 3 is left out, or any character and then
+        /// N6_3X.
+        /// </summary>
+        void ParseN6_3(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_3), "N6_3");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_3, TokenType.t6_4, TokenType.x6);
+            switch (t.Type)
+            {
+                case TokenType.t6_3:
+                    // N6_3 -> 't6_3' N6_4 
+                    t = scanner.Scan(TokenType.t6_3);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_3)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4(current);
+                    break;
+
+                case TokenType.t6_4:
+                    // N6_3 -> 't6_4' N6_4X2 
+                    t = scanner.Scan(TokenType.t6_4);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_4)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4X2(current);
+                    break;
+
+                case TokenType.x6:
+                    // N6_3 -> 'x6' N6_3X 
+                    t = scanner.Scan(TokenType.x6);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x6)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_3X(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_3X, reached after 'x6' at letter 3: the next letter when the character
+        /// replaced letter 3, or letter 3 itself when it was a stray one.
+        /// </summary>
+        void ParseN6_3X(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_3X), "N6_3X");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_4, TokenType.t6_3);
+            switch (t.Type)
+            {
+                case TokenType.t6_4:
+                    // N6_3X -> 't6_4' 
+                    t = scanner.Scan(TokenType.t6_4);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_4)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                case TokenType.t6_3:
+                    // N6_3X -> 't6_3' N6_4 
+                    t = scanner.Scan(TokenType.t6_3);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_3)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_4, the last letter: 't6_4' leads to N6_4X2 and 'x6' to N6_4X1.
+        /// </summary>
+        void ParseN6_4(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_4), "N6_4");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.t6_4, TokenType.x6);
+            switch (t.Type)
+            {
+                case TokenType.t6_4:
+                    // N6_4 -> 't6_4' N6_4X2 
+                    t = scanner.Scan(TokenType.t6_4);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_4)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4X2(current);
+                    break;
+
+                case TokenType.x6:
+                    // N6_4 -> 'x6' N6_4X1 
+                    t = scanner.Scan(TokenType.x6);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x6)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    this.ParseN6_4X1(current);
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_4X1, reached after 'x6' at the last letter: the end of input, or the last
+        /// letter after one stray character.
+        /// </summary>
+        void ParseN6_4X1(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_4X1), "N6_4X1");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.eof, TokenType.t6_4);
+            switch (t.Type)
+            {
+                case TokenType.eof:
+                    // N6_4X1 -> 'eof' 
+                    t = scanner.Scan(TokenType.eof);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.eof)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                case TokenType.t6_4:
+                    // N6_4X1 -> 't6_4' 
+                    t = scanner.Scan(TokenType.t6_4);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.t6_4)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
+        /// <summary>
+        /// Parses N6_4X2, reached after the last letter: the end of input, or one more character
+        /// before it.
+        /// </summary>
+        void ParseN6_4X2(ParseNode parent)
+        {
+            Token t;
+            ParseNode node;
+
+            ParseNode current = parent.CreateNode(scanner.GetToken(TokenType.N6_4X2), "N6_4X2");
+            parent.Nodes.Add(current);
+
+            t = scanner.LookAhead(TokenType.eof, TokenType.x6);
+            switch (t.Type)
+            {
+                case TokenType.eof:
+                    // N6_4X2 -> 'eof' 
+                    t = scanner.Scan(TokenType.eof);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.eof)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                case TokenType.x6:
+                    // N6_4X2 -> 'x6' 
+                    t = scanner.Scan(TokenType.x6);
+                    node = current.CreateNode(t, t.ToString());
+
+                    current.Token.UpdateRange(t);
+                    current.Nodes.Add(node);
+                    if (t.Type != TokenType.x6)
+                    {
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        return;
+                    }
+                    break;
+
+                default:
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    break;
+            }
+
+            parent.Token.UpdateRange(current.Token);
+        }
+
     }
 }

@@ -15,6 +15,14 @@ Public Class ChainCodeFinder
     Private miHeight As Integer
     Private moPicture As Bitmap
     Private t As Integer
+    Private miDirection As Integer
+    Private moLastPoint As Point
+
+    ''' <summary>
+    ''' The steps to the eight neighbours, clockwise from up: up, up-right, right, down-right,
+    ''' down, down-left, left, up-left.
+    ''' </summary>
+    Private Shared ReadOnly maSteps() As Size = {New Size(0, -1), New Size(1, -1), New Size(1, 0), New Size(1, 1), New Size(0, 1), New Size(-1, 1), New Size(-1, 0), New Size(-1, -1)}
 
     Public ReadOnly Property Components As List(Of Component)
         Get
@@ -321,6 +329,39 @@ Public Class ChainCodeFinder
         Loop Until oStart = oPoint
 
         Return oPoints
+    End Function
+
+    ''' <summary>
+    ''' Steps to the next marked pixel clockwise round the outline: starting left of the last step
+    ''' (one turn back after a straight step, two after a diagonal one), the neighbours are tried
+    ''' clockwise and the first marked one is taken and cleared. The start pixel stays marked, so
+    ''' the outline closes on it. A new outline starts at its top-left pixel, as if entered heading
+    ''' right. Returns True when no neighbour is marked.
+    ''' </summary>
+    Private Function GetNewPoint(ByRef oPoint As Point) As Boolean
+        Dim iFirst As Integer
+        Dim iDirection As Integer
+        Dim oNext As Point
+
+        ' Any point but the last one reached is the start of a new outline.
+        If oPoint <> moLastPoint Then
+            miDirection = 2
+        End If
+
+        iFirst = miDirection + If(miDirection Mod 2 = 0, 7, 6)
+        For i = 0 To 7
+            iDirection = (iFirst + i) Mod 8
+            oNext = oPoint + maSteps(iDirection)
+            If mbMatrix(oNext.X, oNext.Y) = True Then
+                mbMatrix(oNext.X, oNext.Y) = False
+                miDirection = iDirection
+                moLastPoint = oNext
+                oPoint = oNext
+                Return False
+            End If
+        Next
+
+        Return True
     End Function
 
     ''' <summary>

@@ -193,7 +193,7 @@ Public Class Main
     Private Sub PrintStopWatch(aoStopWatchData As List(Of StopWatchData))
         Call Print(txtBox3, "Doba trvání jednotlivých částí programu:" & vbNewLine, True)
 
-        Call Print(txtBox3, String.Join(vbNewLine, (From x In aoStopWatchData Select x.ToString)), False)
+        Call Print(txtBox3, String.Join(vbNewLine, (From x In aoStopWatchData Select sLine = x.ToString)), False)
         ' The total is the sum of the step ticks, e.g. steps of 120 ms and 30 ms give 150 ms; the
         ' tabs align it with the step lines.
         Call Print(txtBox3, (New StopWatchData("Celkem" & Chr(9) & Chr(9) & Chr(9) & Chr(9), New TimeSpan(aoStopWatchData.Sum(Function(x) x.Elapsed.Ticks)))).ToString(), False)

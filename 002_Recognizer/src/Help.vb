@@ -1,0 +1,11 @@
+Namespace Recognizer
+
+    Public NotInheritable Class Help
+
+        Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
+            Me.Close()
+        End Sub
+
+    End Class
+
+End Namespace
