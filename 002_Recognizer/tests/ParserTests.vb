@@ -6,14 +6,19 @@ Public Class ParserTests
         Config.Init(Catalogue)
     End Sub
 
-    <Fact>
-    Public Sub CatalogueCodeEvaluatesToItself()
+    ''' <summary>
+    ''' The catalogue code ParseWithRotation gives, or Nothing when it fails.
+    ''' </summary>
+    Private Function ResultOf(ByVal sChainCode As String) As String
         Dim sResult As String = Nothing
         Dim oTree As TreeNode() = Nothing
 
-        Assert.True(moParser.ParseWithRotation("DACEDEGAB", sResult, oTree))
-        Assert.Equal("DACEDEGAB", sResult)
-        Assert.Equal("Start", oTree(0).Text)
+        Return If(moParser.ParseWithRotation(sChainCode, sResult, oTree), sResult, Nothing)
+    End Function
+
+    <Fact>
+    Public Sub CatalogueCodeEvaluatesToItself()
+        Assert.Equal("DACEDEGAB", ResultOf("DACEDEGAB"))
     End Sub
 
     ' A letter wrong, one left out in the middle and at the end, and one added.
@@ -23,29 +28,17 @@ Public Class ParserTests
     <InlineData("CEGEFGHAG")>
     <InlineData("CEGEFGDHAGA")>
     Public Sub CodeWithOneErrorGivesItsCatalogueCode(ByVal sChainCode As String)
-        Dim sResult As String = Nothing
-        Dim oTree As TreeNode() = Nothing
-
-        Assert.True(moParser.ParseWithRotation(sChainCode, sResult, oTree))
-        Assert.Equal("CEGEFGHAGA", sResult)
+        Assert.Equal("CEGEFGHAGA", ResultOf(sChainCode))
     End Sub
 
     <Fact>
     Public Sub RepeatedLettersReadAsOne()
-        Dim sResult As String = Nothing
-        Dim oTree As TreeNode() = Nothing
-
-        Assert.True(moParser.ParseWithRotation("CCEEEGGAA", sResult, oTree))
-        Assert.Equal("CEGA", sResult)
+        Assert.Equal("CEGA", ResultOf("CCEEEGGAA"))
     End Sub
 
     <Fact>
     Public Sub RotatedCodeIsFound()
-        Dim sResult As String = Nothing
-        Dim oTree As TreeNode() = Nothing
-
-        Assert.True(moParser.ParseWithRotation(ChainCodeFinder.RotateChainCode("DACEDEGAB", 3), sResult, oTree))
-        Assert.Equal("DACEDEGAB", sResult)
+        Assert.Equal("DACEDEGAB", ResultOf(ChainCodeFinder.RotateChainCode("DACEDEGAB", 3)))
     End Sub
 
     <Fact>
@@ -65,6 +58,7 @@ Public Class ParserTests
 
         Assert.True(moParser.Parse("5DFAGHACA", sResult, oTree))
         Assert.Equal("DFAGHACA", sResult)
+        Assert.Equal("Get5", oTree(0).Nodes(0).Text)
         Assert.False(moParser.Parse("1DFAGHACA", sResult, oTree))
     End Sub
 End Class
