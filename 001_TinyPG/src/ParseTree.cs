@@ -98,17 +98,12 @@ namespace TinyPG
                     }
                     return "";
                 case TokenType.Get1:
-                    return "CEGEFGHAGA";
                 case TokenType.Get2:
-                    return "CECACEFGA";
                 case TokenType.Get3:
-                    return "DACEDEGAB";
                 case TokenType.Get4:
-                    return "DEGHFGAB";
                 case TokenType.Get5:
-                    return "DFAGHACA";
                 case TokenType.Get6:
-                    return "CEGA";
+                    return Scanner.Codes[Token.Type - TokenType.Get1];
                 default:
                     return null;
             }

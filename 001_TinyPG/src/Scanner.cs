@@ -16,6 +16,11 @@ namespace TinyPG
         private readonly Dictionary<TokenType, Regex> patterns = new Dictionary<TokenType, Regex>();
 
         /// <summary>
+        /// The catalogue's chain codes the grammar was generated for, in the order of Get1 to Get6.
+        /// </summary>
+        internal static readonly string[] Codes = { "CEGEFGHAGA", "CECACEFGA", "DACEDEGAB", "DEGHFGAB", "DFAGHACA", "CEGA" };
+
+        /// <summary>
         /// Tokens passed over without being handed to the parser. The grammar has no terminal to
         /// skip, so a parse leaves it empty.
         /// </summary>
@@ -24,12 +29,8 @@ namespace TinyPG
         public Scanner()
         {
             patterns.Add(TokenType.eof, new Regex(@"^$"));
-            AddCode(1, "CEGEFGHAGA");
-            AddCode(2, "CECACEFGA");
-            AddCode(3, "DACEDEGAB");
-            AddCode(4, "DEGHFGAB");
-            AddCode(5, "DFAGHACA");
-            AddCode(6, "CEGA");
+            for (int i = 0; i < Codes.Length; i++)
+                AddCode(i + 1, Codes[i]);
         }
 
         /// <summary>
