@@ -256,7 +256,7 @@ namespace TinyPG
       parent.Token.UpdateRange(mynode.Token);    
     }
     /// <summary>
-    /// Reached only after x1 in N1_9: t1_10 ends the rule, or t1_9 continues into N1_10.
+    /// Reached only after x1 in N1_9: t1_10 continues into N1_10X2, or t1_9 into N1_10.
     /// </summary>
     private void ParseN1_9X(ParseNode parent) {
       Token token;
@@ -274,8 +274,8 @@ namespace TinyPG
             tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
-          // Unlike the t1_10 branch of N1_9, this branch calls no further rule, so after x1 t1_10
-          // nothing more is parsed here.
+          // As in the t1_10 branch of N1_9, end of input or one stray character follows.
+          ParseN1_10X2(mynode);
           break;
         case TokenType.t1_9: 
           token = scanner.Scan(TokenType.t1_9);

@@ -570,8 +570,7 @@ namespace TinyPG
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
-					// In this rule t2_9 continues into N2_9X2. The same token in N2_8X ends that
-					// branch instead.
+					// In this rule, as in N2_8X, t2_9 continues into N2_9X2.
 					ParseN2_9X2(nt);
 					break;
 				case TokenType.x2:
@@ -616,8 +615,7 @@ namespace TinyPG
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
-					// After t2_9 this branch calls no further rule, so the subtree ends at this
-					// token.
+					ParseN2_9X2(nt);
 					break;
 				case TokenType.t2_8:
 					t = scanner.Scan(TokenType.t2_8);

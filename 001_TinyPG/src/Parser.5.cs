@@ -202,8 +202,7 @@ namespace TinyPG
             var node = parent.CreateNode(scanner.GetToken(TokenType.N3_8X), "N3_8X");
             parent.Nodes.Add(node);
         
-            // A t3_9 here ends the rule with nothing parsed after it. In N3_8, by contrast, t3_9
-            // is followed by N3_9X2.
+            // A t3_9 here is followed by N3_9X2, as in N3_8.
             t = scanner.LookAhead(TokenType.t3_9, TokenType.t3_8);
             switch(t.Type)
             {
@@ -217,8 +216,7 @@ namespace TinyPG
                         tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t3_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
-                    // Nothing follows t3_9 in this rule, so the node holds exactly one token
-                    // child.
+                    ParseN3_9X2(node);
                     break;
                 case TokenType.t3_8:
                     t = scanner.Scan(TokenType.t3_8);

@@ -450,9 +450,8 @@ namespace TinyPG
         }
         
         /// <summary>
-        /// Here the x4 branch is not equivalent to the others. After x4, a t4_8 completes N4_7X
-        /// with no further rule. A bare t4_8 must still be followed by N4_8X2, which wants eof or
-        /// x4. Example: x4 t4_8 ends the rule, while t4_8 alone fails unless eof or x4 follows.
+        /// After x4, N4_7X takes a t4_8 or a t4_7. A t4_8, bare or after x4, must be followed by
+        /// N4_8X2, which wants eof or x4.
         /// </summary>
         private void ParseN4_7(ParseNode parent)
         {
@@ -530,8 +529,8 @@ namespace TinyPG
         }
         
         /// <summary>
-        /// Reached only after x4 in N4_7, with no second x4 allowed. The t4_8 branch is a leaf that
-        /// reads no eof, so whatever follows is left unparsed by this chain.
+        /// Reached only after x4 in N4_7, with no second x4 allowed. The t4_8 branch goes on to
+        /// N4_8X2, as in N4_7.
         /// </summary>
         private void ParseN4_7X(ParseNode parent)
         {
@@ -544,10 +543,9 @@ namespace TinyPG
 			t = scanner.LookAhead(TokenType.t4_8, TokenType.t4_7);
 			switch(t.Type)
 			{
-				// N4_7X = t4_8  ; 
+				// N4_7X = t4_8 N4_8X2  ; 
 				case TokenType.t4_8: // Terminal
 				{
-					// This branch calls no further rule; the rule ends with this single terminal.
 					t = scanner.Scan(TokenType.t4_8);
 					node = nd.CreateNode(t, t.ToString());
 		            nd.Token.UpdateRange(t);
@@ -558,6 +556,8 @@ namespace TinyPG
 	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
+			                        
+                    ParseN4_8X2(nd);
 			        
 					break;
 				}
@@ -711,8 +711,8 @@ namespace TinyPG
         }
         
         /// <summary>
-        /// Reached after t4_8, either in N4_8 or in N4_7's t4_8 branch. It accepts eof or x4 and
-        /// calls no further rule, so nothing after x4 is checked here.
+        /// Reached after t4_8, in N4_8 or in the t4_8 branch of N4_7 or N4_7X. It accepts eof or x4
+        /// and calls no further rule, so nothing after x4 is checked here.
         /// </summary>
         private void ParseN4_8X2(ParseNode parent)
         {

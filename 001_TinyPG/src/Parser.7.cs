@@ -722,8 +722,7 @@ namespace TinyPG
         }
 
         /// <summary>
-        /// Parses N5_7X. N5_7 calls it only after 'x5'. Unlike the other X rules, one of its
-        /// alternatives is a single terminal with nothing after it.
+        /// Parses N5_7X. N5_7 calls it only after 'x5'.
         /// </summary>
         void ParseN5_7X(ParseNode parent)
         {
@@ -737,7 +736,7 @@ namespace TinyPG
             switch (t.Type)
             {
                 case TokenType.t5_8:
-                    // N5_7X -> 't5_8' 
+                    // N5_7X -> 't5_8' N5_8X2 
                     t = scanner.Scan(TokenType.t5_8);
                     node = current.CreateNode(t, t.ToString());
 
@@ -748,8 +747,8 @@ namespace TinyPG
                         tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
-                    // Nothing follows 't5_8' in this alternative, so the rule ends here. N5_7's
-                    // own 't5_8' alternative instead continues with N5_8X2.
+                    // As in N5_7's own 't5_8' alternative, N5_8X2 follows.
+                    this.ParseN5_8X2(current);
                     break;
 
                 case TokenType.t5_7:
@@ -895,8 +894,8 @@ namespace TinyPG
         }
 
         /// <summary>
-        /// Parses N5_8X2, which N5_7 and N5_8 reach after 't5_8': the end of input, or one more
-        /// character before it.
+        /// Parses N5_8X2, which N5_7, N5_7X and N5_8 reach after 't5_8': the end of input, or one
+        /// more character before it.
         /// </summary>
         void ParseN5_8X2(ParseNode parent)
         {
@@ -1299,7 +1298,7 @@ namespace TinyPG
             switch (t.Type)
             {
                 case TokenType.t6_4:
-                    // N6_3X -> 't6_4' 
+                    // N6_3X -> 't6_4' N6_4X2 
                     t = scanner.Scan(TokenType.t6_4);
                     node = current.CreateNode(t, t.ToString());
 
@@ -1310,6 +1309,7 @@ namespace TinyPG
                         tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
+                    this.ParseN6_4X2(current);
                     break;
 
                 case TokenType.t6_3:

@@ -206,7 +206,7 @@ Public Class ChainCodeFinder
         Dim iEnd As Integer
 
         For iSW = 0 To oPoints.Count - 1 - MinLength
-            iR = 0
+            iR = 1
             oW = oPoints.Item(iSW)
             For [iN] = iSW + 1 To oPoints.Count - 1
                 iEnd = oPoints.Count - 1
@@ -244,7 +244,7 @@ Public Class ChainCodeFinder
 
         sRotatedChainCode = ""
 
-        If sChainCode.Length < 2 Then
+        If sChainCode.Length < 1 Then
             RotateChainCode = sChainCode
             Exit Function
         End If

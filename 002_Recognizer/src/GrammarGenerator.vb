@@ -35,7 +35,7 @@ Namespace Recognizer
         Private Sub GenerateRulesRandomErr()
 
             ' The index advances for every line, even an empty one, so i matches the line's
-            ' position from 1.
+            ' position from 1; an empty line gets no Get alternative.
             Dim i As Integer = 1
             Dim sOr, sFullCode As String
             sOr = "" : sFullCode = ""
@@ -43,10 +43,10 @@ Namespace Recognizer
             maRules.Add("") 'První pravidlo rezervováno pro Start -> ...
 
             For Each sCode As String In Me.ChainCodes
-                sOr &= String.Format(" | Get{0}", i)
-                sFullCode &= String.Format("{1}  else if ($Get{0} != null) return $Get{0};", i, vbCrLf)
-
                 If sCode.Length > 0 Then
+                    sOr &= String.Format(" | Get{0}", i)
+                    sFullCode &= String.Format("{1}  else if ($Get{0} != null) return $Get{0};", i, vbCrLf)
+
                     Dim chars() As Char = sCode.ToArray
                     maRules.Add(GetRule("Get" & i, GetSubRule("t" & i, i, "1") & IIf(FullCode, " { return """ & sCode & """; }", "")))
                     ' At position k: the right character, a skipped one (jump to k+2), or any one
@@ -60,7 +60,7 @@ Namespace Recognizer
                     ' last-position rules follow.
                     If sCode.Length > 1 Then
                         maRules.Add(GetRule(GetNonterminal(i, chars.Length - 1), GetSubRule(GetTerminal(i, chars.Length - 1), i, chars.Length) & " | " & GetSubRule(GetTerminal(i, chars.Length), i, chars.Length & "X2") & " | " & GetSubRule("x" & i, i, chars.Length - 1 & "X")))
-                        maRules.Add(GetRule(GetNonterminal(i, chars.Length - 1) & "X", GetTerminal(i, chars.Length) & " | " & GetSubRule(GetTerminal(i, chars.Length - 1), i, chars.Length)))
+                        maRules.Add(GetRule(GetNonterminal(i, chars.Length - 1) & "X", GetSubRule(GetTerminal(i, chars.Length), i, chars.Length & "X2") & " | " & GetSubRule(GetTerminal(i, chars.Length - 1), i, chars.Length)))
                     End If
                     ' After the last character, X2 allows end or one stray character; after a
                     ' stray one, X1 allows end or the real last character.

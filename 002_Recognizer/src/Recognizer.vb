@@ -128,9 +128,9 @@ Public Class StopWatchData
     ''' </summary>
     ''' <returns>Převedený string</returns>
     Public Overrides Function ToString() As String
-        ' Name comes first and already carries its tab padding; the milliseconds print with at
-        ' least two digits, e.g. 7 gives 07 ms.
-        Return String.Format("{1}{0:00} ms", Elapsed.Milliseconds, Name)
+        ' Name comes first and already carries its tab padding; the whole time prints in
+        ' milliseconds with at least two digits, e.g. 7 gives 07 ms and 1.5 s gives 1500 ms.
+        Return String.Format("{1}{0:00} ms", Elapsed.TotalMilliseconds, Name)
     End Function
 End Class
 

@@ -31,6 +31,12 @@ Public Class ParserTests
         Assert.Equal("CEGEFGHAGA", ResultOf(sChainCode))
     End Sub
 
+    ' A wrong last-but-one letter still lets one letter follow the last, as the right one does.
+    <Fact>
+    Public Sub WrongLetterBeforeTheLastTakesOneAfterIt()
+        Assert.Equal("DACEDEGAB", ResultOf("DACEDEGXBX"))
+    End Sub
+
     <Fact>
     Public Sub RepeatedLettersReadAsOne()
         Assert.Equal("CEGA", ResultOf("CCEEEGGAA"))

@@ -69,6 +69,11 @@ Public Class RecognizerTests
         Assert.Equal(iOutlines, oTrees.Count)
     End Sub
 
+    <Fact>
+    Public Sub StepTimeKeepsWholeSeconds()
+        Assert.Equal("Parsování1500 ms", New StopWatchData("Parsování", TimeSpan.FromMilliseconds(1500)).ToString())
+    End Sub
+
     ' Gray parts on a gray ground are split by the catalogue's threshold.
     <Fact>
     Public Sub ThresholdSplitsGrayScene()
