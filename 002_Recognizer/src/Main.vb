@@ -60,11 +60,14 @@ Public Class Main
                     Dim OriginalBmp As System.Drawing.Bitmap = New Drawing.Bitmap(Bmp)
 
                     Recognizer.Recognize(OriginalBmp, chkSubs.Checked, iMinLength, iTolerance, oStopWatchData, oComponents, oTrees)
+                    OriginalBmp.Dispose()
 
                     ' A second fresh copy takes the marks, so Bmp stays unmarked and each run
                     ' draws on a clean image.
                     Dim FinalBmp As System.Drawing.Bitmap = New Drawing.Bitmap(Bmp)
                     ImageFunctions.SetRecognizerResult(FinalBmp, oComponents)
+                    ' The marked copy of the previous run is released; the loaded scene is kept.
+                    If picBox.Image IsNot Bmp Then picBox.Image.Dispose()
                     picBox.Image = FinalBmp
                 End If
             Else
@@ -202,9 +205,13 @@ Public Class Main
     Private Sub SetPicture(sPath As String)
         Try
             ' A file that does not load as a Bitmap lands in the Catch, and Bmp keeps its previous
-            ' image.
+            ' image. Once the new one is shown, the previous scene and its marked copy are released.
+            Dim oOldImage As Image = picBox.Image
+            Dim oOldBmp As System.Drawing.Bitmap = Bmp
             Bmp = DirectCast(Image.FromFile(sPath), System.Drawing.Bitmap)
             picBox.Image = Bmp
+            If oOldImage IsNot Nothing AndAlso oOldImage IsNot oOldBmp Then oOldImage.Dispose()
+            If oOldBmp IsNot Nothing Then oOldBmp.Dispose()
             Call SetMessage(sPath, False)
         Catch ex As Exception
             SetMessage("Nepodařilo se načíst obrázek.", True)

@@ -15,7 +15,7 @@ Public Class Serialization
     ''' <returns>True v případě 'un spěch, jinak false</returns>
     Public Shared Function SerializeToFile(ByVal sFile As String, ByVal oObject As Object) As Boolean
         Dim oSerializer As XmlSerializer
-        Dim oWriter As StreamWriter
+        Dim oWriter As StreamWriter = Nothing
 
         Try
             ' The type comes from the object itself, so Nothing raises an error and returns False
@@ -28,6 +28,7 @@ Public Class Serialization
             oWriter.Close()
             Return True
         Catch e As Exception
+            If oWriter IsNot Nothing Then oWriter.Close()
             Return False
         End Try
     End Function
@@ -40,7 +41,7 @@ Public Class Serialization
     ''' <returns>True v případě 'un spích, jinak false</returns>
     Public Shared Function DeserializeFromFile(ByVal sFile As String, ByRef oObject As Object) As Boolean
         Dim oSerializer As XmlSerializer
-        Dim oReader As StreamReader
+        Dim oReader As StreamReader = Nothing
 
         Try
             oReader = New StreamReader(sFile)
@@ -52,6 +53,7 @@ Public Class Serialization
             oReader.Close()
             Return True
         Catch e As Exception
+            If oReader IsNot Nothing Then oReader.Close()
             Return False
         End Try
     End Function
