@@ -20,6 +20,7 @@ namespace Recognizer.Services
         public LoggingService()
         {
             _logger = new LoggerConfiguration()
+                .MinimumLevel.Verbose()
                 .WriteTo.Debug(LogEventLevel.Verbose, OutputtemplateFormat)
                 .WriteTo.AppCenterSink()
                 .CreateLogger();

@@ -80,7 +80,7 @@ namespace Recognizer.ViewModels
                                     ? _loginViewModel! 
                                     : viewModelFactory.CreateAvailableDestinationsViewModel(user.FirstName))
                             .SelectMany(viewModel => NavigationServiceFactory.Create().Navigate(viewModel))
-                            .Subscribe().DisposeWith(disposables);
+                            .Subscribe(_ => { }, _ => { }).DisposeWith(disposables);
                     })
                     .Subscribe()
                     .DisposeWith(disposables);

@@ -86,7 +86,7 @@ namespace Recognizer.ViewModels
                     // Username, and navigation goes to the available-destinations screen.
                     LoginCommand
                         .Do(e => appCenterService!.SetUserId(Username!))
-                        .Select(user => NavigationServiceFactory.Create()
+                        .SelectMany(user => NavigationServiceFactory.Create()
                             .Navigate(viewModelFactory.CreateAvailableDestinationsViewModel(user?.FirstName!)))
                         .Subscribe(e => LoggingService!.Information("Logged in"));
                 }).Subscribe();

@@ -60,7 +60,7 @@ namespace Recognizer.ViewModels
                         .Subscribe(e => LoggingService.Information("Photo failed."));
                     takePhotoCommand
                         .ObserveOn(RxApp.TaskpoolScheduler)
-                        .SelectMany(photo =>
+                        .SelectMany(photo => Observable.Defer(() =>
                         {
                             // Crops with the capture frame values current at the time of the
                             // photo, so the view must have set them beforehand.
@@ -72,7 +72,14 @@ namespace Recognizer.ViewModels
                                 .Handle(new PhotoRequest(photo.Bytes, croppedPhotoBytes))
                                 .Where(confirmation => confirmation.Confirmed)
                                 .Select(confirmation => (new MediaFile(croppedPhotoBytes), confirmation.Tag));
-                        })
+                        }).Catch<(MediaFile, PhysicalTag), Exception>(e =>
+                        {
+                            // A failed crop or confirmation drops this photo only, so the pipeline
+                            // stays alive for the next one.
+                            ExceptionService.Handle(e);
+
+                            return Observable.Empty<(MediaFile, PhysicalTag)>();
+                        }))
                         .ObserveOn(RxApp.MainThreadScheduler)
                         .Do(_ => IsPhotoUploading = true)
                         .ObserveOn(RxApp.TaskpoolScheduler)

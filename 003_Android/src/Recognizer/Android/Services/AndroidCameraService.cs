@@ -64,6 +64,10 @@ namespace Recognizer.Android.Services
             }
 
             CameraDetails camera = GetBackCamera(cameraManager);
+            if (camera == null)
+            {
+                return;
+            }
 
             global::Android.Util.Size previewSize = GetPreviewOutputSize(cameraView.Display, camera.Characteristics);
 
@@ -181,6 +185,8 @@ namespace Recognizer.Android.Services
             if (disposing)
             {
                 _images?.Dispose();
+                Camera?.Close();
+                CameraThread.QuitSafely();
             }
             base.Dispose(disposing);
         }

@@ -33,8 +33,9 @@ namespace Recognizer.Android.Services
 
         public override void OnDisconnected(CameraDevice camera)
         {
-            // The lock is not released here, unlike in OnError.
             camera.Close();
+
+            _cameraLock.Release();
         }
 
         public override void OnError(CameraDevice camera, CameraError error)

@@ -16,11 +16,9 @@ namespace Recognizer.Android.Services
         public byte[] Crop(MediaFile image, Rectangle rectangle)
         {
             byte[] imageBytes = image.Bytes;
-            Bitmap bitmap = BitmapFactory.DecodeByteArray(imageBytes, 0, imageBytes.Length);
-
-            Bitmap cropedBitmap = Bitmap.CreateBitmap(bitmap, rectangle.X, rectangle.Y,
-                   rectangle.Width, rectangle.Height);
-
+            using (Bitmap bitmap = BitmapFactory.DecodeByteArray(imageBytes, 0, imageBytes.Length))
+            using (Bitmap cropedBitmap = Bitmap.CreateBitmap(bitmap, rectangle.X, rectangle.Y,
+                   rectangle.Width, rectangle.Height))
             using (var memoryStream = new MemoryStream())
             {
                 cropedBitmap.Compress(Bitmap.CompressFormat.Jpeg, 100, memoryStream);

@@ -31,7 +31,9 @@ namespace Recognizer.Android.Views.Initializers
             pageView.WhenActivated(disposables =>
             {
                 // Re-registered on every activation, so whichever navigation page was activated
-                // last is what later resolves as INavigationService.
+                // last is what later resolves as INavigationService. The earlier registration is
+                // dropped, so pages that are gone are not kept.
+                Locator.CurrentMutable.UnregisterAll<INavigationService>();
                 Locator.CurrentMutable.RegisterConstant<INavigationService>(pageView);
             });
 
