@@ -39,7 +39,7 @@ namespace TinyPG
           if (token.Type != TokenType.t1_7) {
             // Newlines are stripped from the token text so the message stays on one line. The
             // error spans the offending token from its start position over its length.
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_7.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_8(mynode);
@@ -50,7 +50,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_8) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_9(mynode);
@@ -61,16 +61,16 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_7X(mynode);
           break;
       // No listed alternative matched. No token is consumed and no nested rule is called, so this
-      // node stays in the tree with no children, and the error uses code 0x0002 rather than the
-      // 0x1001 used for a failed expected token.
+      // node stays in the tree with no children, and the error uses ErrorLevel.NotLL1Rule rather than
+      // the ErrorLevel.Structure used for a failed expected token.
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       // This widens the parent's range to cover everything this rule consumed. It must run after
@@ -96,7 +96,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_8) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_9(mynode);
@@ -107,13 +107,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_7) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_7.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_8(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -134,7 +134,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_8) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_9(mynode);
@@ -145,7 +145,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_9) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10(mynode);
@@ -156,13 +156,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_8X(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -183,7 +183,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_9) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10(mynode);
@@ -194,13 +194,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_8) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_8, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_9(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -221,7 +221,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_9) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10(mynode);
@@ -232,7 +232,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_10) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           // After t1_10 the only continuation is N1_10X2, which requires eof or x1 next.
@@ -244,13 +244,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_9X(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -271,7 +271,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_10) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           // As in the t1_10 branch of N1_9, end of input or one stray character follows.
@@ -283,13 +283,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_9) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_9, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -310,7 +310,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_10) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10X2(mynode);
@@ -321,13 +321,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN1_10X1(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -349,7 +349,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.eof) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.eof.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.eof, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           break;
@@ -359,12 +359,12 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t1_10) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t1_10, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -386,7 +386,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.eof) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.eof.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.eof, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           break;
@@ -396,12 +396,12 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -421,7 +421,7 @@ namespace TinyPG
       mynode.Token.UpdateRange(token);
       mynode.Nodes.Add(node);
       if (token.Type != TokenType.t2) {
-         tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+         tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
          return;
       }
       ParseN2_1(mynode);
@@ -445,7 +445,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_2(mynode);
@@ -456,7 +456,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_3(mynode);
@@ -467,13 +467,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_1X(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -494,7 +494,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_3(mynode);
@@ -505,13 +505,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_1) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_2(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -532,7 +532,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_3(mynode);
@@ -543,7 +543,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_3) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_4(mynode);
@@ -554,13 +554,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.x2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.x2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_2X(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    
@@ -581,7 +581,7 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_3) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_4(mynode);
@@ -592,13 +592,13 @@ namespace TinyPG
           mynode.Token.UpdateRange(token);
           mynode.Nodes.Add(node);
           if (token.Type != TokenType.t2_2) {
-            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found. Expected "+TokenType.t2_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
             return;
           }
           ParseN2_3(mynode);
           break;
       default :
-      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+      tree.Errors.Add(new ParseError("Unexpected token '"+ token.Text.Replace("\n", "")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
       break;
       }
       parent.Token.UpdateRange(mynode.Token);    

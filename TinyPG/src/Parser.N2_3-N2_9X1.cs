@@ -39,7 +39,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_3;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						// Returning here, rather than breaking, skips the parent range update at
 						// the end. The parent's range then does not grow to cover this node.
 						return;
@@ -55,7 +55,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_4;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_5(nt);
@@ -67,16 +67,16 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_3X(nt);
 					break;
-				// This is reached when none of the accepted tokens is next. It records code 0x0002
+				// This is reached when none of the accepted tokens is next. It records ErrorLevel.NotLL1Rule
 				// with no expected type and consumes nothing. It breaks instead of returning, so
 				// the parent range is still updated with whatever this node holds.
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			// Ranges grow bottom-up. Each rule widens its parent only after all of its children
@@ -106,7 +106,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_4;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					// This matches N2_3's t2_4 case: after a skip the jump ahead still leads to
@@ -120,14 +120,14 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_3;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					// After a skip, t2_3 still leads to N2_4, as it would without the marker.
 					ParseN2_4(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -154,7 +154,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_4;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_5(nt);
@@ -166,7 +166,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_5;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_6(nt);
@@ -178,13 +178,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_4X(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -211,7 +211,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_5;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_6(nt);
@@ -223,13 +223,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_4;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_5(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -255,7 +255,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_5;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_6(nt);
@@ -267,7 +267,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_6;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_7(nt);
@@ -279,13 +279,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_5X(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -311,7 +311,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_6;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_7(nt);
@@ -323,13 +323,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_5;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_6(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -355,7 +355,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_6;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_7(nt);
@@ -367,7 +367,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_7;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_8(nt);
@@ -379,13 +379,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_6X(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -411,7 +411,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_7;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_8(nt);
@@ -423,13 +423,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_6;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_7(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -455,7 +455,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_7;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_8(nt);
@@ -467,7 +467,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_8;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9(nt);
@@ -479,13 +479,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_7X(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -511,7 +511,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_8;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9(nt);
@@ -523,13 +523,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_7;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_8(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -555,7 +555,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_8;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9(nt);
@@ -567,7 +567,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_9;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					// In this rule, as in N2_8X, t2_9 continues into N2_9X2.
@@ -580,13 +580,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_8X(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -612,7 +612,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_9;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9X2(nt);
@@ -624,13 +624,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_8;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -656,7 +656,7 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_9;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9X2(nt);
@@ -668,13 +668,13 @@ namespace TinyPG
 					err = t.Type != TokenType.x2;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					ParseN2_9X1(nt);
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);
@@ -702,7 +702,7 @@ namespace TinyPG
 					err = t.Type != TokenType.eof;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					// Once eof is scanned nothing else is read, so the tree ends with this node.
@@ -714,13 +714,13 @@ namespace TinyPG
 					err = t.Type != TokenType.t2_9;
 					if( err )
 					{
-						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9.ToString(), 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
 					}
 					// Here t2_9 ends the branch. In N2_9 the same token continues into N2_9X2.
 					break;
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 			}
 			parent.Token.UpdateRange(nt.Token);

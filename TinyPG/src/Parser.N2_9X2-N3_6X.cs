@@ -39,7 +39,7 @@ namespace TinyPG
 					// Newlines are removed from the token text so the message stays on one line.
 					// The offending token's start position and length locate the error in the
 					// input.
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.eof.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					// Returning here skips the final range update, so the parent's range does not
 					// grow to cover this node.
 					return;
@@ -54,7 +54,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x2))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				break;
@@ -63,7 +63,7 @@ namespace TinyPG
 					// This error has a different code from the per-token errors and names no
 					// expected token, because no alternative matched at all. Nothing is scanned,
 					// so the offending token is left in the input.
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				// Unlike the per-token errors, this branch does not return. The parent is still
 				// widened, using this node's range as GetToken first set it.
 				break;
@@ -93,7 +93,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				// On a mismatch no N3_1 node is created and the parent's range is left unchanged.
 				if(!(token.Type==TokenType.t3))
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 				else 
 				{
 					ParseN3_1(n);
@@ -131,7 +131,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_1))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				// The child is reached only after t3_1 matched. If the child records an error,
@@ -148,7 +148,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_2))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				// t3_2 skips one level, going straight to N3_3 rather than N3_2.
@@ -163,7 +163,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				// After x3 the X rule must consume one of the two normal continuations. x3 is not
@@ -172,7 +172,7 @@ namespace TinyPG
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This widens the parent with everything scanned beneath this node, including the
@@ -207,7 +207,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_2))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_3(n);
@@ -221,14 +221,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_1))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_1.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_2(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This is reached after either alternative or the default error, but not after a
@@ -262,7 +262,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_2))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_3(n);
@@ -276,7 +276,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_4(n);
@@ -290,14 +290,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_2X(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// Child ranges are already folded into n.Token at this point, so the parent gets the
@@ -330,7 +330,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_2))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_3(n);
@@ -344,14 +344,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_4(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This widens the parent unless a per-token error returned early above.
@@ -383,7 +383,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_4(n);
@@ -397,7 +397,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_4))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_5(n);
@@ -411,14 +411,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_3X(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This carries the widened range up one level of the chain.
@@ -449,7 +449,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_4))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_5(n);
@@ -463,14 +463,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_4(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This is skipped only by the early returns in the cases above.
@@ -502,7 +502,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_4))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_5(n);
@@ -516,7 +516,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_5))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_6(n);
@@ -530,14 +530,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_4X(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This widens the parent after any nested levels have widened this node.
@@ -568,7 +568,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_5))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_6(n);
@@ -582,14 +582,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_4))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_5(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This is skipped only when a per-token error returned early.
@@ -620,7 +620,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_5))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_6(n);
@@ -634,7 +634,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_6))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_7(n);
@@ -648,14 +648,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_5X(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This widens the parent with the span collected in this node.
@@ -686,7 +686,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_6))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_7(n);
@@ -700,14 +700,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_5))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_6(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This is skipped only by the early returns above.
@@ -739,7 +739,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_6))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_7(n);
@@ -753,7 +753,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_7))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_7.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_8(n);
@@ -767,14 +767,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.x3))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.x3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_6X(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This widens the parent after the nested levels finish, whether or not they recorded
@@ -807,7 +807,7 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_7))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_7.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_8(n);
@@ -821,14 +821,14 @@ namespace TinyPG
 				n.Nodes.Add(node); // add token node to current node ( we use node instead of n because we want to include this node into the parsetree)
 				if(!(token.Type==TokenType.t3_6))
 				{
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6.ToString(), 0x1001, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found. Expected " + TokenType.t3_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 					return;
 				}
 				ParseN3_7(n);
 				break;
 
 				default:
-					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", 0x0002, 0, token.StartPos, token.StartPos, token.Length));
+					tree.Errors.Add(new ParseError("Unexpected token '" + token.Text.Replace("\n","") + "' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
 				break;
 			} 
 			// This is skipped only when a per-token error returned early, as in every rule here.

@@ -40,10 +40,10 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_4)
 	                {
-	                    // 0x1001 marks a scanned terminal whose type differs from the one the
+	                    // ErrorLevel.Structure marks a scanned terminal whose type differs from the one the
 	                    // branch expects. Newlines are stripped from the token text to keep the
 	                    // message on one line, but carriage returns are kept.
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    // Returning here skips the range update at the end of the method, so the
 	                    // parent does not take in this node's range. The calling rule method still
 	                    // runs on to its own break and range update.
@@ -67,7 +67,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_5)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -85,7 +85,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -95,10 +95,10 @@ namespace TinyPG
 				}
 				default:
 				{
-                    // 0x0002 marks that the lookahead token fits no alternative. Nothing is
+                    // ErrorLevel.NotLL1Rule marks that the lookahead token fits no alternative. Nothing is
                     // consumed, the rule node stays childless, and execution falls through to the
                     // range update.
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -133,7 +133,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_5)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -151,7 +151,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -161,7 +161,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -194,7 +194,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_5)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -212,7 +212,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_6)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -230,7 +230,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -240,7 +240,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -273,7 +273,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_6)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -291,7 +291,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_5)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -301,7 +301,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -334,7 +334,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_6)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -352,7 +352,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_7)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -370,7 +370,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -380,7 +380,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -413,7 +413,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_7)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -431,7 +431,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_6)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -441,7 +441,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -474,7 +474,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_7)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -492,7 +492,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_8)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -510,7 +510,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -520,7 +520,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -553,7 +553,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_8)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -571,7 +571,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_7)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -581,7 +581,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -615,7 +615,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_8)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -633,7 +633,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -643,7 +643,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -678,7 +678,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.eof)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			        
@@ -694,7 +694,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t4_8)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t4_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			        
@@ -702,7 +702,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -736,7 +736,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.eof)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			        
@@ -752,7 +752,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x4)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			        
@@ -760,7 +760,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -779,7 +779,7 @@ namespace TinyPG
             ParseNode nd = parent.CreateNode(scanner.GetToken(TokenType.Get5), "Get5");
             parent.Nodes.Add(nd);
 			
-			// With one possible token there is no lookahead switch and no 0x0002 error; a wrong
+			// With one possible token there is no lookahead switch and no ErrorLevel.NotLL1Rule error; a wrong
 			// token is reported through the check below.
 			t = scanner.Scan(TokenType.t5);
 			node = nd.CreateNode(t, t.ToString());
@@ -788,7 +788,7 @@ namespace TinyPG
             
             if (t.Type != TokenType.t5)
             {
-                tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                 // A missing t5 stops here, so N5_1 is never parsed and the parent's range is not
                 // widened.
                 return;
@@ -825,7 +825,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t5_1)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_1, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -843,7 +843,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t5_2)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -861,7 +861,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.x5)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -872,7 +872,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  
@@ -906,7 +906,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t5_2)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -924,7 +924,7 @@ namespace TinyPG
 		            
 	                if (t.Type != TokenType.t5_1)
 	                {
-	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+	                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_1, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 	                    return;
 	                }	
 			                        
@@ -934,7 +934,7 @@ namespace TinyPG
 				}
 				default:
 				{
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 0x0002, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
 					break;
 				}
 			}  

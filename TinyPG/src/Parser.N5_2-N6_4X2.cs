@@ -45,7 +45,7 @@ namespace TinyPG
                     {
                         // Newlines are stripped from the token text so the message stays on one
                         // line.
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         // Returning here skips the range update at the end of the method, so the
                         // parent's span is not widened to cover this node, even though the node is
                         // already in the parent's child list. The rest of the rule's alternative
@@ -68,7 +68,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_4(current);
@@ -85,7 +85,7 @@ namespace TinyPG
                     // before N5_2X is entered, so no N5_2X node is created.
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // N5_2X is entered only after 'x5' has been scanned and added as this node's
@@ -95,9 +95,9 @@ namespace TinyPG
 
                 default:
                     // No alternative matched, so no Scan runs and this node stays in the tree with
-                    // no children. Code 2 marks this case. A failed Scan inside a chosen
-                    // alternative uses 0x1001 and names the expected type instead.
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    // no children. ErrorLevel.NotLL1Rule marks this case. A failed Scan inside
+                    // a chosen alternative uses ErrorLevel.Structure and names the expected type instead.
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -134,7 +134,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_4(current);
@@ -149,14 +149,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_2)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_3(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -187,7 +187,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // The 't5_3' alternative here and N5_2's 't5_2' alternative both pass control
@@ -205,7 +205,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_5(current);
@@ -220,14 +220,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_3X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -258,7 +258,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_5(current);
@@ -273,14 +273,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_4(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -311,7 +311,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_5(current);
@@ -326,7 +326,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_6(current);
@@ -341,14 +341,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_4X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -379,7 +379,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_6(current);
@@ -394,14 +394,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_5(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -431,7 +431,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_6(current);
@@ -446,7 +446,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_7(current);
@@ -461,7 +461,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // The X rule's node is created inside the call, under this node. An 'x5' path
@@ -470,7 +470,7 @@ namespace TinyPG
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -501,7 +501,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_7(current);
@@ -516,14 +516,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_6(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -553,7 +553,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_7(current);
@@ -568,7 +568,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_7)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_8(current);
@@ -583,14 +583,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_6X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -621,7 +621,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_7)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_8(current);
@@ -636,14 +636,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_7(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -674,7 +674,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_7)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_8(current);
@@ -689,7 +689,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_8)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // This is the same continuation N5_8 uses after its 't5_8'. Input "t5_8 …"
@@ -707,14 +707,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_7X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -744,7 +744,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_8)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // As in N5_7's own 't5_8' alternative, N5_8X2 follows.
@@ -760,7 +760,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_7)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // 't5_7' leads to N5_8 here, as in N5_7's first alternative. Input "x5 t5_7 …"
@@ -769,7 +769,7 @@ namespace TinyPG
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -802,7 +802,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_8)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN5_8X2(current);
@@ -817,7 +817,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // The 'x5' path at this level ends in N5_8X1, which stops after one more
@@ -826,7 +826,7 @@ namespace TinyPG
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -862,7 +862,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.eof)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // There is no nonterminal after 'eof', so the rule ends with the tree closed
@@ -878,7 +878,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t5_8)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t5_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     // After 't5_8' the rule ends as well. Anything that follows is left for the
@@ -886,7 +886,7 @@ namespace TinyPG
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -917,7 +917,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.eof)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
@@ -931,13 +931,13 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x5)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -964,7 +964,7 @@ namespace TinyPG
             current.Nodes.Add(node);
             if (t.Type != TokenType.t6)
             {
-                tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                 return;
             }
             this.ParseN6_1(current);
@@ -996,7 +996,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_1)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_2(current);
@@ -1011,7 +1011,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_2)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_3(current);
@@ -1026,14 +1026,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_1X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1064,7 +1064,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_2)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_3(current);
@@ -1079,14 +1079,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_1)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_1, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_2(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1117,7 +1117,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_2)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_3(current);
@@ -1132,7 +1132,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4(current);
@@ -1147,14 +1147,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_2X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1185,7 +1185,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4(current);
@@ -1200,14 +1200,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_2)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_3(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1238,7 +1238,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4(current);
@@ -1253,7 +1253,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4X2(current);
@@ -1268,14 +1268,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_3X(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1306,7 +1306,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4X2(current);
@@ -1321,14 +1321,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_3)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1358,7 +1358,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4X2(current);
@@ -1373,14 +1373,14 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     this.ParseN6_4X1(current);
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1411,7 +1411,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.eof)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
@@ -1425,13 +1425,13 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.t6_4)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t6_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 
@@ -1462,7 +1462,7 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.eof)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
@@ -1476,13 +1476,13 @@ namespace TinyPG
                     current.Nodes.Add(node);
                     if (t.Type != TokenType.x6)
                     {
-                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, 0x1001, 0, t.StartPos, t.StartPos, t.Length));
+                        tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
                         return;
                     }
                     break;
 
                 default:
-                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", 2, 0, t.StartPos, t.StartPos, t.Length));
+                    tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found.", ErrorLevel.NotLL1Rule, 0, t.StartPos, t.StartPos, t.Length));
                     break;
             }
 

@@ -99,7 +99,7 @@ private void ParseStart(ParseNode parent)
                 // This error is added without consuming anything, so EOF is then scanned at the
                 // same position and the same text can be reported again as an unexpected token at
                 // EOF.
-                tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+                tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
                 break;
         }
 		}
@@ -111,10 +111,10 @@ private void ParseStart(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.eof)) {
-						// Errors for a wrong token at a fixed grammar position use code 4097;
-						// errors for a failed choice use code 2, so callers can tell the two
-						// apart.
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.eof, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						// Errors for a wrong token at a fixed grammar position use
+						// ErrorLevel.Structure; errors for a failed choice use ErrorLevel.NotLL1Rule,
+						// so callers can tell the two apart.
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						// Returning here skips the final UpdateRange, so the parent's range never
 						// grows to cover this Start branch when EOF is missing.
 						return;
@@ -144,7 +144,7 @@ private void ParseGet1(ParseNode parent)
 					// Get1 is left unparsed and the remaining text ends up at the EOF check in
 					// ParseStart.
 					if (!(token.Type == TokenType.t1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				// An error inside N1_1 does not stop this method; it still widens the parent's
@@ -180,7 +180,7 @@ private void ParseN1_1(ParseNode parent)
 					if (!(token.Type == TokenType.t1_1)) {
 						// Newlines are removed so the message stays on one line; carriage returns
 						// are left in.
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_2(branch);
@@ -194,7 +194,7 @@ private void ParseN1_1(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_2)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_3(branch);
@@ -208,7 +208,7 @@ private void ParseN1_1(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_1X(branch);
@@ -217,7 +217,7 @@ private void ParseN1_1(ParseNode parent)
         default:
             // Reached when the lookahead is none of the listed types; nothing is consumed, and the
             // enclosing rules carry on with the same next token.
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -246,7 +246,7 @@ private void ParseN1_1X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_2)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_3(branch);
@@ -260,14 +260,14 @@ private void ParseN1_1X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_2(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -294,7 +294,7 @@ private void ParseN1_2(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_2)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_3(branch);
@@ -308,7 +308,7 @@ private void ParseN1_2(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_3)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_4(branch);
@@ -322,14 +322,14 @@ private void ParseN1_2(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_2X(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -356,7 +356,7 @@ private void ParseN1_2X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_3)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_4(branch);
@@ -370,14 +370,14 @@ private void ParseN1_2X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_2)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_2, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_3(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -404,7 +404,7 @@ private void ParseN1_3(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_3)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_4(branch);
@@ -418,7 +418,7 @@ private void ParseN1_3(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_4)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_5(branch);
@@ -432,14 +432,14 @@ private void ParseN1_3(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_3X(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -466,7 +466,7 @@ private void ParseN1_3X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_4)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_5(branch);
@@ -480,14 +480,14 @@ private void ParseN1_3X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_3)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_3, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_4(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -514,7 +514,7 @@ private void ParseN1_4(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_4)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_5(branch);
@@ -528,7 +528,7 @@ private void ParseN1_4(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_5)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_6(branch);
@@ -542,14 +542,14 @@ private void ParseN1_4(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_4X(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -576,7 +576,7 @@ private void ParseN1_4X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_5)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_6(branch);
@@ -590,14 +590,14 @@ private void ParseN1_4X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_4)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_4, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_5(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -624,7 +624,7 @@ private void ParseN1_5(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_5)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_6(branch);
@@ -638,7 +638,7 @@ private void ParseN1_5(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_6)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_7(branch);
@@ -652,14 +652,14 @@ private void ParseN1_5(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_5X(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -686,7 +686,7 @@ private void ParseN1_5X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_6)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_7(branch);
@@ -700,14 +700,14 @@ private void ParseN1_5X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_5)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_5, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_6(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -734,7 +734,7 @@ private void ParseN1_6(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_6)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_7(branch);
@@ -748,7 +748,7 @@ private void ParseN1_6(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_7)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_7, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_8(branch);
@@ -762,14 +762,14 @@ private void ParseN1_6(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.x1)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.x1, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_6X(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
@@ -796,7 +796,7 @@ private void ParseN1_6X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_7)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_7, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_7, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_8(branch);
@@ -810,14 +810,14 @@ private void ParseN1_6X(ParseNode parent)
 					branch.Token.UpdateRange(token);
 					branch.Nodes.Add(node);
 					if (!(token.Type == TokenType.t1_6)) {
-						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, 4097, 0, token.StartPos, token.StartPos, token.Length));
+						tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found. Expected " + TokenType.t1_6, ErrorLevel.Structure, 0, token.StartPos, token.StartPos, token.Length));
 						return;
 					}
 				ParseN1_7(branch);
             break;
 		}
         default:
-            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", 2, 0, token.StartPos, token.StartPos, token.Length));
+            tree.Errors.Add(new ParseError("Unexpected token '"+token.Text.Replace("\n","")+"' found.", ErrorLevel.NotLL1Rule, 0, token.StartPos, token.StartPos, token.Length));
             break;
     }
 
