@@ -1,7 +1,4 @@
 using System;
-using System.IO.Compression;
-using System.Xml.Serialization;
-using TinyPG;
 namespace TinyPG
 {
 	public partial class Parser
@@ -15,7 +12,6 @@ namespace TinyPG
 		private void ParseN2_3(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			// The rule node is attached to the parent before anything is scanned. A failing branch
 			// therefore still leaves this node, and any tokens added so far, in the tree alongside
@@ -36,8 +32,7 @@ namespace TinyPG
 					nt.Nodes.Add(node);
 					// This checks that Scan returned the type the lookahead reported. The token
 					// node was added just above, so on a mismatch the bad token stays in the tree.
-					err = t.Type != TokenType.t2_3;
-					if( err )
+					if (t.Type != TokenType.t2_3)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						// Returning here, rather than breaking, skips the parent range update at
@@ -52,8 +47,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_4);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_4;
-					if( err )
+					if (t.Type != TokenType.t2_4)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -64,8 +58,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -90,7 +83,6 @@ namespace TinyPG
 		private void ParseN2_3X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_3X), "N2_3X");
 			parent.Nodes.Add(nt);
@@ -103,8 +95,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_4);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_4;
-					if( err )
+					if (t.Type != TokenType.t2_4)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -117,8 +108,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_3);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_3;
-					if( err )
+					if (t.Type != TokenType.t2_3)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_3, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -139,7 +129,6 @@ namespace TinyPG
 		private void ParseN2_4(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_4), "N2_4");
 			parent.Nodes.Add(nt);
@@ -151,8 +140,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_4);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_4;
-					if( err )
+					if (t.Type != TokenType.t2_4)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -163,8 +151,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_5);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_5;
-					if( err )
+					if (t.Type != TokenType.t2_5)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -175,8 +162,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -196,7 +182,6 @@ namespace TinyPG
 		private void ParseN2_4X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_4X), "N2_4X");
 			parent.Nodes.Add(nt);
@@ -208,8 +193,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_5);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_5;
-					if( err )
+					if (t.Type != TokenType.t2_5)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -220,8 +204,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_4);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_4;
-					if( err )
+					if (t.Type != TokenType.t2_4)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_4, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -240,7 +223,6 @@ namespace TinyPG
 		private void ParseN2_5(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_5), "N2_5");
 			parent.Nodes.Add(nt);
@@ -252,8 +234,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_5);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_5;
-					if( err )
+					if (t.Type != TokenType.t2_5)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -264,8 +245,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_6);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_6;
-					if( err )
+					if (t.Type != TokenType.t2_6)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -276,8 +256,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -296,7 +275,6 @@ namespace TinyPG
 		private void ParseN2_5X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_5X), "N2_5X");
 			parent.Nodes.Add(nt);
@@ -308,8 +286,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_6);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_6;
-					if( err )
+					if (t.Type != TokenType.t2_6)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -320,8 +297,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_5);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_5;
-					if( err )
+					if (t.Type != TokenType.t2_5)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_5, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -340,7 +316,6 @@ namespace TinyPG
 		private void ParseN2_6(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_6), "N2_6");
 			parent.Nodes.Add(nt);
@@ -352,8 +327,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_6);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_6;
-					if( err )
+					if (t.Type != TokenType.t2_6)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -364,8 +338,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_7);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_7;
-					if( err )
+					if (t.Type != TokenType.t2_7)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -376,8 +349,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -396,7 +368,6 @@ namespace TinyPG
 		private void ParseN2_6X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_6X), "N2_6X");
 			parent.Nodes.Add(nt);
@@ -408,8 +379,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_7);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_7;
-					if( err )
+					if (t.Type != TokenType.t2_7)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -420,8 +390,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_6);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_6;
-					if( err )
+					if (t.Type != TokenType.t2_6)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_6, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -440,7 +409,6 @@ namespace TinyPG
 		private void ParseN2_7(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_7), "N2_7");
 			parent.Nodes.Add(nt);
@@ -452,8 +420,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_7);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_7;
-					if( err )
+					if (t.Type != TokenType.t2_7)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -464,8 +431,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_8);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_8;
-					if( err )
+					if (t.Type != TokenType.t2_8)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -476,8 +442,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -496,7 +461,6 @@ namespace TinyPG
 		private void ParseN2_7X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_7X), "N2_7X");
 			parent.Nodes.Add(nt);
@@ -508,8 +472,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_8);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_8;
-					if( err )
+					if (t.Type != TokenType.t2_8)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -520,8 +483,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_7);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_7;
-					if( err )
+					if (t.Type != TokenType.t2_7)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_7, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -540,7 +502,6 @@ namespace TinyPG
 		private void ParseN2_8(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_8), "N2_8");
 			parent.Nodes.Add(nt);
@@ -552,8 +513,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_8);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_8;
-					if( err )
+					if (t.Type != TokenType.t2_8)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -564,8 +524,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_9);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_9;
-					if( err )
+					if (t.Type != TokenType.t2_9)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -577,8 +536,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -597,7 +555,6 @@ namespace TinyPG
 		private void ParseN2_8X(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_8X), "N2_8X");
 			parent.Nodes.Add(nt);
@@ -609,8 +566,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_9);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_9;
-					if( err )
+					if (t.Type != TokenType.t2_9)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -621,8 +577,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_8);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_8;
-					if( err )
+					if (t.Type != TokenType.t2_8)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_8, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -641,7 +596,6 @@ namespace TinyPG
 		private void ParseN2_9(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_9), "N2_9");
 			parent.Nodes.Add(nt);
@@ -653,8 +607,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_9);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_9;
-					if( err )
+					if (t.Type != TokenType.t2_9)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -665,8 +618,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.x2);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.x2;
-					if( err )
+					if (t.Type != TokenType.x2)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.x2, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -686,7 +638,6 @@ namespace TinyPG
 		private void ParseN2_9X1(ParseNode parent)
 		{
 			Token t;
-			bool err;
 			ParseNode node;
 			ParseNode nt = parent.CreateNode(scanner.GetToken(TokenType.N2_9X1), "N2_9X1");
 			parent.Nodes.Add(nt);
@@ -699,8 +650,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.eof);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.eof;
-					if( err )
+					if (t.Type != TokenType.eof)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.eof, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;
@@ -711,8 +661,7 @@ namespace TinyPG
 					t = scanner.Scan(TokenType.t2_9);
 					node = nt.CreateNode(t, t.ToString()); nt.Token.UpdateRange(t);
 					nt.Nodes.Add(node);
-					err = t.Type != TokenType.t2_9;
-					if( err )
+					if (t.Type != TokenType.t2_9)
 					{
 						tree.Errors.Add(new ParseError("Unexpected token '" + t.Text.Replace("\n", "") + "' found. Expected " + TokenType.t2_9, ErrorLevel.Structure, 0, t.StartPos, t.StartPos, t.Length));
 						return;

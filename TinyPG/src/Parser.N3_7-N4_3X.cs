@@ -1,5 +1,4 @@
 using System;
-using TinyPG;
 
 namespace TinyPG
 {
