@@ -379,14 +379,14 @@ Public Class ChainCodeFinder
 
         ReDim mbMatrix(miWidth, miHeight)
 
-        bBytes = SetImageByteArray(iStride)
+        bBytes = GetImageByteArray(iStride)
         For j = 1 To miHeight - 1
             For i = 1 To miWidth - 1
                 iStart = j * iStride + i * 3
                 iNorth = (j - 1) * iStride + i * 3
-                iWest = j * iStride + (i * 3 + 3)
+                iEast = j * iStride + (i * 3 + 3)
                 iSouth = (j + 1) * iStride + i * 3
-                iEast = j * iStride + (i * 3 - 3)
+                iWest = j * iStride + (i * 3 - 3)
                 ' In 24bpp data the first byte of a pixel is its blue value.
                 If bBytes(iStart) = 0 Then
                     mbMatrix(i, j) = bBytes(iStart) <> bBytes(iNorth) Or bBytes(iStart) <> bBytes(iWest) Or bBytes(iStart) <> bBytes(iSouth) Or bBytes(iStart) <> bBytes(iEast)
@@ -395,7 +395,7 @@ Public Class ChainCodeFinder
         Next
     End Sub
 
-    Private Function SetImageByteArray(ByRef iStride As Integer) As Byte()
+    Private Function GetImageByteArray(ByRef iStride As Integer) As Byte()
         Dim iBytes As Integer
         Dim oRectangle As New Rectangle(0, 0, moPicture.Width, moPicture.Height)
         Dim oData As BitmapData = moPicture.LockBits(oRectangle, ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)

@@ -29,7 +29,7 @@ Namespace Recognizer
         ''' </summary>
         Public Sub Generate()
             GenerateRulesRandomErr()
-            GenerataTerminals()
+            GenerateTerminals()
         End Sub
 
         Private Sub GenerateRulesRandomErr()
@@ -95,7 +95,7 @@ Namespace Recognizer
             Return String.Format("t{0}_{1}", t1, t2)
         End Function
 
-        Private Sub GenerataTerminals()
+        Private Sub GenerateTerminals()
             Dim i As Integer = 1
             maTerminals.Add(GenerateTerminal("eof", "^$"))
             For Each sCode As String In Me.ChainCodes

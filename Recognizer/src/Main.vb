@@ -90,14 +90,12 @@ Public Class Main
                         }
                     )
 
-                    Dim Components As List(Of Component) = AllComponents
-
-                    Recognizer.Recognize(Components, oStopWatchData, oComponents, oTrees)
+                    Recognizer.Recognize(AllComponents, oStopWatchData, oComponents, oTrees)
 
                     ' The result name is read from the first entry of the list after Recognize has
                     ' run.
-                    If Components.Count > 0 And Not String.IsNullOrEmpty(Components.First.Name) Then
-                        SetMessage(Components.First.Name, False)
+                    If AllComponents.Count > 0 And Not String.IsNullOrEmpty(AllComponents.First.Name) Then
+                        SetMessage(AllComponents.First.Name, False)
                     Else
                         SetMessage("Nenalezeno", False)
                     End If
@@ -199,7 +197,7 @@ Public Class Main
         Call Print(txtBox3, String.Join(vbNewLine, (From x In aoStopWatchData Select sLine = x.ToString)), False)
         ' The total is the sum of the step ticks, e.g. steps of 120 ms and 30 ms give 150 ms; the
         ' tabs align it with the step lines.
-        Call Print(txtBox3, (New StopWatchData("Celkem" & Chr(9) & Chr(9) & Chr(9) & Chr(9), New TimeSpan(aoStopWatchData.Sum(Function(x) x.Elapsed.Ticks)))).ToString(), False)
+        Call Print(txtBox3, (New StopWatchData("Celkem" & vbTab & vbTab & vbTab & vbTab, New TimeSpan(aoStopWatchData.Sum(Function(x) x.Elapsed.Ticks)))).ToString(), False)
     End Sub
 
     Private Sub SetPicture(sPath As String)

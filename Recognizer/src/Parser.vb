@@ -20,7 +20,7 @@ Public Class Parser
     ''' <param name="sChainCode">Zadaný řetězec</param>
     ''' <param name="sResult">Převedený výraz</param>
     ''' <param name="oResTree">Rozparsovaný výraz do stromu</param>
-    ''' <returns>True v případě téhož zadaný výraz je validní, jinak false.</returns>
+    ''' <returns>True v případě, že zadaný výraz je validní, jinak false.</returns>
     Public Function ParseWithRotation(ByVal sChainCode As String, ByRef sResult As String, ByRef oResTree As TreeNode()) As Boolean
         ' Rotations are the outer loop and subtypes the inner one, so up to 8 × ComponentCount
         ' parses are tried and the first that succeeds wins.
@@ -46,7 +46,7 @@ Public Class Parser
     ''' <param name="sChainCode">Zadaný řetězec</param>
     ''' <param name="sResult">Převedený výraz</param>
     ''' <param name="oResTree">Rozparsovaný výraz do stromu</param>
-    ''' <returns>True v případě téhož zadaný výraz je validní, jinak false.</returns>
+    ''' <returns>True v případě, že zadaný výraz je validní, jinak false.</returns>
     Public Function Parse(ByVal sChainCode As String, ByRef sResult As String, ByRef oResTree As TreeNode()) As Boolean
         Dim oTree As TinyPG.ParseTree = poParser.Parse(sChainCode)
         oResTree = oTree.Nodes.ConvertAll(Of TreeNode)(New Converter(Of TinyPG.ParseNode, TreeNode)(AddressOf Convert)).ToArray()

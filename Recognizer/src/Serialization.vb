@@ -12,7 +12,7 @@ Public Class Serialization
     ''' </summary>
     ''' <param name="sFile">Jméno souboru</param>
     ''' <param name="oObject">Objekt k serializaci</param>
-    ''' <returns>True v případě 'un spěch, jinak false</returns>
+    ''' <returns>True v případě úspěchu, jinak false</returns>
     Public Shared Function SerializeToFile(ByVal sFile As String, ByVal oObject As Object) As Boolean
         Dim oSerializer As XmlSerializer
         Dim oWriter As StreamWriter = Nothing
@@ -38,7 +38,7 @@ Public Class Serialization
     ''' </summary>
     ''' <param name="sFile">Jméno souboru</param>
     ''' <param name="oObject">Objekt pro načtení</param>
-    ''' <returns>True v případě 'un spích, jinak false</returns>
+    ''' <returns>True v případě úspěchu, jinak false</returns>
     Public Shared Function DeserializeFromFile(ByVal sFile As String, ByRef oObject As Object) As Boolean
         Dim oSerializer As XmlSerializer
         Dim oReader As StreamReader = Nothing
