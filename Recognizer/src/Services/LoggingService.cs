@@ -14,14 +14,14 @@ namespace Recognizer.Services
         /// <summary>
         /// Produces lines such as "[14:03:07 INF] Recognizer.Services.LogoutService: Logged out".
         /// </summary>
-        private const string OutputtemplateFormat = @"[{Timestamp:HH:mm:ss} {Level:u3}] {SourceContext}: {Message:lj}{NewLine}{Exception}";
+        private const string OutputTemplateFormat = @"[{Timestamp:HH:mm:ss} {Level:u3}] {SourceContext}: {Message:lj}{NewLine}{Exception}";
         private readonly ILogger _logger;
 
         public LoggingService()
         {
             _logger = new LoggerConfiguration()
                 .MinimumLevel.Verbose()
-                .WriteTo.Debug(LogEventLevel.Verbose, OutputtemplateFormat)
+                .WriteTo.Debug(LogEventLevel.Verbose, OutputTemplateFormat)
                 .WriteTo.AppCenterSink()
                 .CreateLogger();
         }

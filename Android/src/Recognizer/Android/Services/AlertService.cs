@@ -17,42 +17,42 @@ namespace Recognizer.Android.Services
         {
             // The handler completes only after the user answers, so the interaction waits for the
             // dialog to close.
-            return interaction.RegisterHandler<Unit>(y =>
+            return interaction.RegisterHandler<Unit>(interactionContext =>
             {
                 var subject = new Subject<Unit>();
 
                 // Without a negative option the dialog cannot be cancelled, so the positive button
                 // is the only way out.
-                var x = new AlertDialog.Builder(context)
+                var builder = new AlertDialog.Builder(context)
                     .SetCancelable(false)
-                    .SetTitle(y.Input.Title)
-                    .SetMessage(y.Input.Message)
-                    .SetPositiveButton(y.Input.PositiveOption, (sender, args) =>
+                    .SetTitle(interactionContext.Input.Title)
+                    .SetMessage(interactionContext.Input.Message)
+                    .SetPositiveButton(interactionContext.Input.PositiveOption, (sender, args) =>
                     {
-                        y.SetOutput(true);
+                        interactionContext.SetOutput(true);
                         subject.OnCompleted();
                     });
 
                 // Only an Alert carries a negative option; it also makes the dialog cancellable,
                 // and a cancel counts as false.
-                if (y.Input is Alert alert) //Mono doesnt support is not expression
+                if (interactionContext.Input is Alert alert) //Mono doesnt support is not expression
                 {
-                    x.SetCancelable(true)
+                    builder.SetCancelable(true)
                     .SetNegativeButton(alert.NegativeOption, (sender, args) =>
                     {
-                        y.SetOutput(false);
+                        interactionContext.SetOutput(false);
                         subject.OnCompleted();
                     });
                 }
 
-                AlertDialog alertDialog = x.Show();
+                AlertDialog alertDialog = builder.Show();
 
                 // Back press or outside tap arrives here, not through a button, so it has to set
                 // the output too.
                 alertDialog.Events().CancelEvent
                     .Do(_ =>
                     {
-                        y.SetOutput(false);
+                        interactionContext.SetOutput(false);
                         subject.OnCompleted();
                     })
                     .Subscribe();
